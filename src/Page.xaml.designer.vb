@@ -139,4 +139,32 @@ Partial Public Class Page
     '''</remarks>
     Friend WithEvents crowd_wma As Global.System.Windows.Controls.MediaElement
     
+    Private _contentLoaded As Boolean
+    
+    '''<summary>
+    '''InitializeComponent
+    '''</summary>
+    <System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+    Public Sub InitializeComponent()
+        If _contentLoaded Then
+            Return
+        End If
+        _contentLoaded = true
+        System.Windows.Application.LoadComponent(Me,New System.Uri("/BobbleHeadBoxing;component/Page.xaml", System.UriKind.Relative))
+        Me.LayoutRoot = CType(Me.FindName("LayoutRoot"),Global.System.Windows.Controls.Canvas)
+        Me.Platform = CType(Me.FindName("Platform"),Global.System.Windows.Controls.Canvas)
+        Me.txtScore = CType(Me.FindName("txtScore"),Global.System.Windows.Controls.TextBlock)
+        Me.txtPlr2Score = CType(Me.FindName("txtPlr2Score"),Global.System.Windows.Controls.TextBlock)
+        Me.rctPlr1DamageCntnr = CType(Me.FindName("rctPlr1DamageCntnr"),Global.System.Windows.Shapes.Rectangle)
+        Me.rctPlr1Damage = CType(Me.FindName("rctPlr1Damage"),Global.System.Windows.Shapes.Rectangle)
+        Me.rctPlr2DamageCntnr = CType(Me.FindName("rctPlr2DamageCntnr"),Global.System.Windows.Shapes.Rectangle)
+        Me.rctPlr2Damage = CType(Me.FindName("rctPlr2Damage"),Global.System.Windows.Shapes.Rectangle)
+        Me.Bell_wma = CType(Me.FindName("Bell_wma"),Global.System.Windows.Controls.MediaElement)
+        Me.hit_wma = CType(Me.FindName("hit_wma"),Global.System.Windows.Controls.MediaElement)
+        Me.miss_wma = CType(Me.FindName("miss_wma"),Global.System.Windows.Controls.MediaElement)
+        Me.Boo_wma = CType(Me.FindName("Boo_wma"),Global.System.Windows.Controls.MediaElement)
+        Me.clap_wma = CType(Me.FindName("clap_wma"),Global.System.Windows.Controls.MediaElement)
+        Me.knock_down_wma = CType(Me.FindName("knock_down_wma"),Global.System.Windows.Controls.MediaElement)
+        Me.crowd_wma = CType(Me.FindName("crowd_wma"),Global.System.Windows.Controls.MediaElement)
+    End Sub
 End Class

@@ -103,15 +103,15 @@ Partial Public Class Page
         'Determine hit damage levels based on difficulty
 
         Select Case objMenu.DifficultyLevel
-            Case MainMenu.enLevel.Hard
+            Case MainMenu.enLevel.enExpert
                 sngPlayerHitDamage = 2
                 sngComputerPlayerHitDamage = 0.5
                 Exit Select
-            Case MainMenu.enLevel.Medium
+            Case MainMenu.enLevel.enNormal
                 sngPlayerHitDamage = 1
                 sngComputerPlayerHitDamage = 1
                 Exit Select
-            Case MainMenu.enLevel.Easy
+            Case MainMenu.enLevel.enEasy
                 sngPlayerHitDamage = 1
                 sngComputerPlayerHitDamage = 1.5
                 Exit Select
@@ -415,7 +415,7 @@ Partial Public Class Page
 
                         ' Only a hit that lands while damage is already at 100 or more knocks the
                         ' boxer down. The hit that pushes damage past 100 just adds damage, so on
-                        ' Hard (2 per hit) a computer at 99 goes to 101 and falls on the next
+                        ' Expert (2 per hit) a computer at 99 goes to 101 and falls on the next
                         ' landing jab. A knockdown resets damage to 1 and scores 50 on top of the
                         ' 1 for the hit.
                         If CompPlayer.Damage < 100 Then
