@@ -65,6 +65,7 @@ Namespace Silverlight
         Private Sub SetAttribute(item As Object, attribute As XAttribute, component As Object, names As Dictionary(Of String, Object))
             Dim name = attribute.Name.LocalName
             If attribute.IsNamespaceDeclaration Then Return
+            Dim handlerEvent = item.GetType().GetEvent(name)
             If name = "Name" Then
                 names(attribute.Value) = item
                 If TypeOf item Is FrameworkElement Then DirectCast(item, FrameworkElement).Name = attribute.Value
@@ -74,9 +75,8 @@ Namespace Silverlight
                 ' An attached value, such as Canvas.Left, set through its owner's Set method.
                 Dim setter = Types(name.Substring(0, name.IndexOf("."c))).GetMethod("Set" & name.Substring(name.IndexOf("."c) + 1))
                 setter.Invoke(Nothing, {item, Convert(attribute.Value, setter.GetParameters()(1).ParameterType)})
-            ElseIf item.GetType().GetEvent(name) IsNot Nothing Then
+            ElseIf handlerEvent IsNot Nothing Then
                 ' An event hooks the component's method of that name, private ones included.
-                Dim handlerEvent = item.GetType().GetEvent(name)
                 Dim handler = component.GetType().GetMethod(attribute.Value, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
                 handlerEvent.AddEventHandler(item, [Delegate].CreateDelegate(handlerEvent.EventHandlerType, component, handler))
             Else
