@@ -92,10 +92,14 @@ Partial Public Class Page
         CompPlayer.AnimRightJab.Begin()
         CompPlayer.AnimLeftJab.Begin()
 
-        ' Scores and the round counter reset here, but damage and KO flags are left as they are.
+        ' Scores, the round counter, damage and KO flags reset here.
         intRound = 0
         intPlr1Score = 0
         intPlr2Score = 0
+        Rocky.Damage = 0
+        CompPlayer.Damage = 0
+        blnPlayerKO = False
+        blnComputerPlayerKO = False
 
         objGameStatus = enGameStates.gsPlaying
 

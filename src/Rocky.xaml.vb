@@ -28,10 +28,10 @@ Partial Public Class Rocky
 
         Try
             ' Math.Sin reads this value as radians, so the phase advances 5 for each elapsed
-            ' second.
+            ' second and wraps at a full turn, 2 pi.
             sngDegrees += 5.0 * elapsed.TotalSeconds
-            If sngDegrees > 360 Then
-                sngDegrees -= 360
+            If sngDegrees > 2 * Math.PI Then
+                sngDegrees -= 2 * Math.PI
             End If
 
             ' Damage scales both swings: damage 10 tilts the head up to 3 degrees and bobs it up

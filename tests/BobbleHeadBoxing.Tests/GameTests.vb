@@ -220,6 +220,9 @@ Public Class GameTests
         For Each hidden In {"player1", "player2", "RoundClock"}
             Assert.Equal(Visibility.Collapsed, Find(hidden).Visibility)
         Next
+        Plugin.Click("txtNewGame")
+        Assert.Equal(0.0F, Boxer("player1").Damage)
+        Assert.Equal(0.0F, Boxer("player2").Damage)
     End Sub
 
     <Fact>
