@@ -6,7 +6,7 @@ Imports System.Windows.Media.Animation
 
 Partial Public Class Rocky
 
-    Dim sngDegrees As Single = 0
+    Dim sngWobblePhase As Single = 0
     Dim sngWobbleAngle As Single = 0
     Dim sngBobAmount As Single = 0
     Dim sngDamage As Single = 0
@@ -27,17 +27,17 @@ Partial Public Class Rocky
     Public Sub Wobble(elapsed As TimeSpan)
 
         Try
-            ' Math.Sin reads this value as radians, so the phase advances 5 for each elapsed
-            ' second and wraps at a full turn, 2 pi.
-            sngDegrees += 5.0 * elapsed.TotalSeconds
-            If sngDegrees > 2 * Math.PI Then
-                sngDegrees -= 2 * Math.PI
+            ' The phase is in radians: it advances 5 for each elapsed second and wraps at a full
+            ' turn, 2 pi.
+            sngWobblePhase += 5.0 * elapsed.TotalSeconds
+            If sngWobblePhase > 2 * Math.PI Then
+                sngWobblePhase -= 2 * Math.PI
             End If
 
             ' Damage scales both swings: damage 10 tilts the head up to 3 degrees and bobs it up
             ' to 1 unit. Zero damage holds the head still.
-            sngWobbleAngle = (0.3 * sngDamage) * Math.Sin(sngDegrees)
-            sngBobAmount = (0.1 * sngDamage) * Math.Sin(sngDegrees * 3)
+            sngWobbleAngle = (0.3 * sngDamage) * Math.Sin(sngWobblePhase)
+            sngBobAmount = (0.1 * sngDamage) * Math.Sin(sngWobblePhase * 3)
 
             RotateHead.Angle = sngWobbleAngle
             MoveHead.Y = sngBobAmount
